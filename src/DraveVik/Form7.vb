@@ -123,7 +123,6 @@ Public Class Form7
     Private Sub Button3_Click_1(sender As Object, e As EventArgs)
         Try
             Koneksi()
-            Dim txtCari As Object = Nothing
             Dim adapter As New OdbcDataAdapter("SELECT * FROM tbl_guru WHERE username LIKE ?", conn)
             adapter.SelectCommand.Parameters.AddWithValue("@keyword", "%" & CStr(txtCari.Text) & "%")
             Dim dt As New DataTable()

@@ -10,6 +10,7 @@ Namespace SmartGlassesInspection
         Private _videoQuality As Integer = 720
         Private _frameRate As Integer = 30
         Private _connectionStatus As String = "Disconnected"
+        Private _sessionStart As DateTime
 
         Public Event SessionStarted(ByVal expertName As String)
         Public Event SessionStopped()
@@ -77,6 +78,7 @@ Namespace SmartGlassesInspection
             _isSessionActive = True
             _currentExpert = expertName
             _connectionStatus = "Connected"
+            _sessionStart = DateTime.Now
             
             InitializeVideoStream()
             SendConnectionMessage("Session started by inspector.")
@@ -159,11 +161,9 @@ Namespace SmartGlassesInspection
                     VideoQuality += 180
                     Console.WriteLine($"Video quality increased to {_videoQuality}p")
                 Case "decrease quality"
-                    VideoQuality -= 180
-                    ' The setter accepts any positive value, so from 360 it stores 180 and raises
-                    ' the event with 180. This line then puts the floor of 360 straight into the
-                    ' field, which raises no event.
-                    If _videoQuality < 360 Then _videoQuality = 360
+                    ' The floor of 360 is applied before the setter, so the event tells the
+                    ' quality that is kept.
+                    VideoQuality = Math.Max(VideoQuality - 180, 360)
                     Console.WriteLine($"Video quality decreased to {_videoQuality}p")
                 Case Else
                     Console.WriteLine($"Unrecognized voice command: {command}")
@@ -248,11 +248,8 @@ Namespace SmartGlassesInspection
                 Return TimeSpan.Zero
             End If
 
-            ' Static local, set on the first call made while a session is active rather than in
-            ' StartSession, and kept for the life of this instance. Later sessions measure from
-            ' that same first moment.
-            Static startTime As DateTime = DateTime.Now
-            Return DateTime.Now - startTime
+            ' Measured from the moment StartSession marked the current session active.
+            Return DateTime.Now - _sessionStart
         End Function
 
         Public Function AdjustBrightness(ByVal level As Integer) As Boolean

@@ -1,7 +1,7 @@
 Namespace SubscriberMaintenance
 Public Class SubscriberEditor
-    Private ReadOnly db As New Object
-    Private Sqldb As Object
+    Private ReadOnly db As New Sqldb
+    Private Sqldb As Sqldb
     Private DGV2 As Object
     Public Property DGV1 As Object
 
