@@ -11,6 +11,7 @@ Public Class Form7Tests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Close()
+        Query("persiapanukk", "DELETE FROM tbl_guru WHERE username LIKE 'test_%'")
     End Sub
 
     Private Function Grid() As DataGridView

@@ -12,6 +12,7 @@ Public Class SubscriberEditorTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Close()
+        Query("RD", "DELETE FROM FKLRD WHERE FK01 LIKE 'T''%'")
     End Sub
 
     Private Function Keys() As IEnumerable(Of String)
