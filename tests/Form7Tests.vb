@@ -55,7 +55,11 @@ Public Class Form7Tests
         Find(Of TextBox)(form, "tbx_foto").Text = "/tmp/ani.png"
         Assert.Equal({"Data berhasil disimpan!"}, Answer(Sub() Click("Button5"), "OK"))
         Dim row = Query("persiapanukk", "SELECT * FROM tbl_guru WHERE username = 'test_ani'").Rows.Cast(Of DataRow)().Single()
-        Assert.Equal({"test_ani", "rahasia", "Operator", "/tmp/ani.png"}, row.ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal({"test_ani", "Operator", "/tmp/ani.png"}, {row("username"), row("status_user"), row("foto")})
+        Dim stored = CStr(row("password")).Split(":"c)
+        Using kdf As New Security.Cryptography.Rfc2898DeriveBytes("rahasia", Convert.FromBase64String(stored(1)), CInt(stored(0)), Security.Cryptography.HashAlgorithmName.SHA256)
+            Assert.Equal(stored(2), Convert.ToBase64String(kdf.GetBytes(32)))
+        End Using
         Assert.Equal("", Find(Of TextBox)(form, "tbx_username").Text)
         Assert.Contains(CType(Grid().DataSource, DataTable).Rows.Cast(Of DataRow)(), Function(r) CStr(r("username")) = "test_ani")
     End Sub
@@ -107,14 +111,14 @@ Public Class Form7Tests
     Public Sub SearchShowsTheMatchingUsers()
         Query("persiapanukk", "INSERT INTO tbl_guru (username, password, status_user, foto) VALUES ('test_eko', 'x', 'Admin', ''), ('test_eka', 'x', 'Admin', ''), ('test_fajar', 'x', 'Admin', '')")
         Find(Of TextBox)(form, "txtCari").Text = "test_ek"
-        Click("Button8")
+        Click("Button3")
         Assert.Equal({"test_eko", "test_eka"}, CType(Grid().DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("username"))))
     End Sub
 
     <Fact>
     Public Sub TheEyeShowsAndHidesThePassword()
         Dim password = Find(Of TextBox)(form, "tbx_password")
-        Dim eye = Find(Of Button)(form, "Button3")
+        Dim eye = Find(Of Button)(form, "Button7")
         Assert.True(password.UseSystemPasswordChar)
         eye.PerformClick()
         Assert.False(password.UseSystemPasswordChar)
@@ -122,6 +126,7 @@ Public Class Form7Tests
         eye.PerformClick()
         Assert.True(password.UseSystemPasswordChar)
         Assert.Equal("👁", eye.Text)
+        Assert.Equal("Cari", Find(Of Button)(form, "Button3").Text)
     End Sub
 
 End Class

@@ -44,7 +44,7 @@ Friend Module Helpers
     End Sub
 
     Function Query(database As String, sql As String, ParamArray values As Object()) As DataTable
-        Using conn As New OdbcConnection("Driver={MySQL ODBC 8.4 ANSI Driver};Server=localhost;Database=" & database & ";User=root;Password=;"),
+        Using conn As New OdbcConnection(Configuration.ConfigurationManager.ConnectionStrings(database).ConnectionString),
               adapter As New OdbcDataAdapter(sql, conn)
             For Each value In values
                 adapter.SelectCommand.Parameters.AddWithValue("?", value)

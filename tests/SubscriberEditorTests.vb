@@ -98,6 +98,14 @@ Public Class SubscriberEditorTests
     End Sub
 
     <Fact>
+    Public Sub DeleteAndUndoWithNoSelectedRowDoNothing()
+        Find(Of DataGridView)(form, "DGV1").CurrentCell = Nothing
+        Answer(Sub() Find(Of Button)(form, "DeleteButton").PerformClick(), "Yes")
+        Answer(Sub() Find(Of Button)(form, "UndoButton").PerformClick(), "Yes")
+        Assert.Equal(2, Keys().Count(Function(k) k.StartsWith("T'")))
+    End Sub
+
+    <Fact>
     Public Sub UndoRereadsTheSubscriber()
         Choose("T'01")
         Detail()(9).Cells(2).Value = "山田"

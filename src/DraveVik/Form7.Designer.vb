@@ -20,7 +20,7 @@ Partial Class Form7
     Friend WithEvents Button4 As System.Windows.Forms.Button
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents Button6 As System.Windows.Forms.Button
-    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
     Friend WithEvents txtCari As System.Windows.Forms.TextBox
 
     'NOTE: Me.Name is not set here: Form7's Shared field name would take it.
@@ -39,7 +39,7 @@ Partial Class Form7
         Me.Button4 = New System.Windows.Forms.Button()
         Me.Button5 = New System.Windows.Forms.Button()
         Me.Button6 = New System.Windows.Forms.Button()
-        Me.Button8 = New System.Windows.Forms.Button()
+        Me.Button7 = New System.Windows.Forms.Button()
         Me.txtCari = New System.Windows.Forms.TextBox()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
         Me.SuspendLayout()
@@ -85,12 +85,12 @@ Partial Class Form7
         Me.tbx_password.Size = New System.Drawing.Size(165, 22)
         Me.tbx_password.UseSystemPasswordChar = True
         '
-        'Button3
+        'Button7
         '
-        Me.Button3.Location = New System.Drawing.Point(270, 41)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(30, 24)
-        Me.Button3.Text = "👁"
+        Me.Button7.Location = New System.Drawing.Point(270, 41)
+        Me.Button7.Name = "Button7"
+        Me.Button7.Size = New System.Drawing.Size(30, 24)
+        Me.Button7.Text = "👁"
         '
         'ComboBox1
         '
@@ -159,12 +159,12 @@ Partial Class Form7
         Me.txtCari.Name = "txtCari"
         Me.txtCari.Size = New System.Drawing.Size(200, 22)
         '
-        'Button8
+        'Button3
         '
-        Me.Button8.Location = New System.Drawing.Point(310, 299)
-        Me.Button8.Name = "Button8"
-        Me.Button8.Size = New System.Drawing.Size(75, 24)
-        Me.Button8.Text = "Cari"
+        Me.Button3.Location = New System.Drawing.Point(310, 299)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(75, 24)
+        Me.Button3.Text = "Cari"
         '
         'DataGridView1
         '
@@ -180,8 +180,8 @@ Partial Class Form7
         '
         Me.ClientSize = New System.Drawing.Size(784, 564)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label1, Me.Label2, Me.Label3, Me.Label4, Me.Label5,
-            Me.tbx_username, Me.tbx_password, Me.Button3, Me.ComboBox1, Me.tbx_foto, Me.Button1, Me.PictureBox2,
-            Me.Button5, Me.Button2, Me.Button4, Me.Button6, Me.txtCari, Me.Button8, Me.DataGridView1})
+            Me.tbx_username, Me.tbx_password, Me.Button7, Me.ComboBox1, Me.tbx_foto, Me.Button1, Me.PictureBox2,
+            Me.Button5, Me.Button2, Me.Button4, Me.Button6, Me.txtCari, Me.Button3, Me.DataGridView1})
         Me.Text = "Data User"
         AddHandler Me.Load, AddressOf Me.Form7_Load
         AddHandler Me.Button1.Click, AddressOf Me.Button1_Click
@@ -189,8 +189,8 @@ Partial Class Form7
         AddHandler Me.Button2.Click, AddressOf Me.Button2_Click
         AddHandler Me.Button4.Click, AddressOf Me.Button4_Click
         AddHandler Me.Button6.Click, AddressOf Me.Button2_Click_1
-        AddHandler Me.Button8.Click, AddressOf Me.Button3_Click_1
-        AddHandler CType(Me.Button3, System.Windows.Forms.Button).Click, AddressOf Me.Button7_Click
+        AddHandler CType(Me.Button3, System.Windows.Forms.Button).Click, AddressOf Me.Button3_Click_1
+        AddHandler Me.Button7.Click, AddressOf Me.Button7_Click
         AddHandler CType(Me.tbx_username, System.Windows.Forms.TextBox).KeyDown, AddressOf Me.tbx_username_KeyDown
         AddHandler CType(Me.tbx_password, System.Windows.Forms.TextBox).KeyDown, AddressOf Me.tbx_password_KeyDown
         AddHandler CType(Me.ComboBox1, System.Windows.Forms.ComboBox).KeyDown, AddressOf Me.ComboBox1_KeyDown

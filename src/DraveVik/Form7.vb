@@ -18,7 +18,8 @@ Public Class Form7
     Public Property tbx_foto As Object
 
     Sub Koneksi()
-        conn = New OdbcConnection("Driver={MySQL ODBC 8.4 ANSI Driver};Server=localhost;Database=persiapanukk;User=root;Password=;")
+        If conn IsNot Nothing Then conn.Close()
+        conn = New OdbcConnection(Configuration.ConfigurationManager.ConnectionStrings("persiapanukk").ConnectionString)
         If conn.State = ConnectionState.Closed Then conn.Open()
     End Sub
 
@@ -74,7 +75,7 @@ Public Class Form7
             Dim query As String = "INSERT INTO tbl_guru (username, password, status_user, foto) VALUES(?, ?, ?, ?)"
             cmd = New OdbcCommand(query, conn)
             cmd.Parameters.AddWithValue("@username", CStr(tbx_username.Text))
-            cmd.Parameters.AddWithValue("@password", CStr(tbx_password.Text))
+            cmd.Parameters.AddWithValue("@password", HashPassword(CStr(tbx_password.Text)))
             cmd.Parameters.AddWithValue("@status_user", CStr(ComboBox1.Text))
             cmd.Parameters.AddWithValue("@foto", foto)
             cmd.ExecuteNonQuery()
@@ -85,6 +86,16 @@ Public Class Form7
             MsgBox("Gagal menyimpan data: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A salted PBKDF2 (SHA-256) hash of the password: iterations, salt and hash, the last two in
+    ''' Base64, joined by colons.
+    ''' </summary>
+    Private Function HashPassword(password As String) As String
+        Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(password, 16, 100000, Security.Cryptography.HashAlgorithmName.SHA256)
+            Return "100000:" & Convert.ToBase64String(kdf.Salt) & ":" & Convert.ToBase64String(kdf.GetBytes(32))
+        End Using
+    End Function
 
     Private Sub Button2_Click(sender As Object, e As EventArgs)
         Bersihkan()
@@ -139,11 +150,11 @@ Public Class Form7
         If passwordVisible Then
             tbx_password.UseSystemPasswordChar = True
             passwordVisible = False
-            Button3.Text = "👁"
+            Button7.Text = "👁"
         Else
             tbx_password.UseSystemPasswordChar = False
             passwordVisible = True
-            Button3.Text = "🚫"
+            Button7.Text = "🚫"
         End If
     End Sub
 

@@ -218,9 +218,9 @@ Namespace SmartGlassesInspection
             Try
                 ' Always 1280x720, whatever VideoQuality is set to.
                 Using bmp = New Bitmap(1280, 720) ' 720p
-                    Using g = Graphics.FromImage(bmp)
+                    Using g = Graphics.FromImage(bmp), font = New Font("Arial", 20)
                         g.Clear(Color.Black) ' Placeholder
-                        g.DrawString("Captured Feed", New Font("Arial", 20), Brushes.White, New Point(10, 10))
+                        g.DrawString("Captured Feed", font, Brushes.White, New Point(10, 10))
                     End Using
                     bmp.Save(filename, ImageFormat.Png)
                 End Using

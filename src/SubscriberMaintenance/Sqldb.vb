@@ -2,7 +2,8 @@ Imports System.Data.Odbc
 
 Namespace SubscriberMaintenance
 ''' <summary>
-''' The data access of the subscriber editor. Each TID names the database its SQL runs in.
+''' The data access of the subscriber editor. Each TID names the connection string, in App.config,
+''' of the database that its SQL runs in.
 ''' </summary>
 Public Class Sqldb
     Public Enum TID
@@ -10,7 +11,7 @@ Public Class Sqldb
     End Enum
 
     Private Function Connect(tid As TID) As OdbcConnection
-        Dim conn As New OdbcConnection("Driver={MySQL ODBC 8.4 ANSI Driver};Server=localhost;Database=" & tid.ToString() & ";User=root;Password=;")
+        Dim conn As New OdbcConnection(Configuration.ConfigurationManager.ConnectionStrings(tid.ToString()).ConnectionString)
         conn.Open()
         Return conn
     End Function

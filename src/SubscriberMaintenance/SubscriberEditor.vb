@@ -52,7 +52,9 @@ Public Class SubscriberEditor
             Exit Sub
         End If
 
-        ' The key comes from the row selected in the list, not from the detail grid.
+        ' The key comes from the row selected in the list, not from the detail grid. With no row
+        ' selected, for example once the list is empty, nothing is deleted.
+        If DGV1.CurrentRow Is Nothing Then Exit Sub
         Dim sSQL As String = "Delete From FKLRD Where FK01 = '" & EscapeSql(DGV1.CurrentRow.Cells(0).Value) & "'"
 
         db.ExeSQL(Sqldb.TID.RD, sSQL)
@@ -93,7 +95,9 @@ Public Class SubscriberEditor
             Exit Sub
         End If
 
-        ' Rereads the record from the database, discarding edits made in DGV2.
+        ' Rereads the record from the database, discarding edits made in DGV2. With no row selected in
+        ' the list there is nothing to reread.
+        If DGV1.CurrentRow Is Nothing Then Exit Sub
         LoadDetail(DGV1.CurrentRow.Cells(0).Value)
     End Sub
 
