@@ -93,7 +93,7 @@ Public Class Form7
     ''' </summary>
     Private Function HashPassword(password As String) As String
         Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(password, 16, 100000, Security.Cryptography.HashAlgorithmName.SHA256)
-            Return "100000:" & Convert.ToBase64String(kdf.Salt) & ":" & Convert.ToBase64String(kdf.GetBytes(32))
+            Return kdf.IterationCount & ":" & Convert.ToBase64String(kdf.Salt) & ":" & Convert.ToBase64String(kdf.GetBytes(32))
         End Using
     End Function
 
