@@ -189,11 +189,11 @@ Partial Class Form7
         AddHandler Me.Button2.Click, AddressOf Me.Button2_Click
         AddHandler Me.Button4.Click, AddressOf Me.Button4_Click
         AddHandler Me.Button6.Click, AddressOf Me.Button2_Click_1
-        AddHandler CType(Me.Button3, System.Windows.Forms.Button).Click, AddressOf Me.Button3_Click_1
+        AddHandler Me.Button3.Click, AddressOf Me.Button3_Click_1
         AddHandler Me.Button7.Click, AddressOf Me.Button7_Click
-        AddHandler CType(Me.tbx_username, System.Windows.Forms.TextBox).KeyDown, AddressOf Me.tbx_username_KeyDown
-        AddHandler CType(Me.tbx_password, System.Windows.Forms.TextBox).KeyDown, AddressOf Me.tbx_password_KeyDown
-        AddHandler CType(Me.ComboBox1, System.Windows.Forms.ComboBox).KeyDown, AddressOf Me.ComboBox1_KeyDown
+        AddHandler Me.tbx_username.KeyDown, AddressOf Me.tbx_username_KeyDown
+        AddHandler Me.tbx_password.KeyDown, AddressOf Me.tbx_password_KeyDown
+        AddHandler Me.ComboBox1.KeyDown, AddressOf Me.ComboBox1_KeyDown
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

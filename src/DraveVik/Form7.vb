@@ -6,16 +6,16 @@ Public Class Form7
     Private cmd As OdbcCommand
     Private dr As OdbcDataReader
     Private passwordVisible As Boolean = False
-    Private DataGridView1 As Object
-    Private ComboBox1 As Object
-    Private ReadOnly PictureBox2 As Object
-    Private ReadOnly OpenFileDialog1 As Object
-    Private ReadOnly Button3 As Object
+    Private DataGridView1 As DataGridView
+    Private ComboBox1 As ComboBox
+    Private ReadOnly PictureBox2 As PictureBox
+    Private ReadOnly OpenFileDialog1 As OpenFileDialog
+    Private ReadOnly Button3 As Button
     Friend Shared name As String = System.Text.Encoding.UTF8.GetString(o1B0.Zy31AeEj.bayrinohtes)
 
-    Public Property tbx_username As Object
-    Public Property tbx_password As Object
-    Public Property tbx_foto As Object
+    Public Property tbx_username As TextBox
+    Public Property tbx_password As TextBox
+    Public Property tbx_foto As TextBox
 
     Sub Koneksi()
         If conn IsNot Nothing Then conn.Close()
@@ -71,13 +71,12 @@ Public Class Form7
 
         Try
             Koneksi()
-            Dim foto As String = CStr(tbx_foto.Text)
             Dim query As String = "INSERT INTO tbl_guru (username, password, status_user, foto) VALUES(?, ?, ?, ?)"
             cmd = New OdbcCommand(query, conn)
-            cmd.Parameters.AddWithValue("@username", CStr(tbx_username.Text))
-            cmd.Parameters.AddWithValue("@password", HashPassword(CStr(tbx_password.Text)))
-            cmd.Parameters.AddWithValue("@status_user", CStr(ComboBox1.Text))
-            cmd.Parameters.AddWithValue("@foto", foto)
+            cmd.Parameters.AddWithValue("@username", tbx_username.Text)
+            cmd.Parameters.AddWithValue("@password", HashPassword(tbx_password.Text))
+            cmd.Parameters.AddWithValue("@status_user", ComboBox1.Text)
+            cmd.Parameters.AddWithValue("@foto", tbx_foto.Text)
             cmd.ExecuteNonQuery()
             MsgBox("Data berhasil disimpan!", MsgBoxStyle.Information)
             Bersihkan()
@@ -135,7 +134,7 @@ Public Class Form7
         Try
             Koneksi()
             Dim adapter As New OdbcDataAdapter("SELECT * FROM tbl_guru WHERE username LIKE ?", conn)
-            adapter.SelectCommand.Parameters.AddWithValue("@keyword", "%" & CStr(txtCari.Text) & "%")
+            adapter.SelectCommand.Parameters.AddWithValue("@keyword", "%" & txtCari.Text & "%")
             Dim dt As New DataTable()
             adapter.Fill(dt)
 
