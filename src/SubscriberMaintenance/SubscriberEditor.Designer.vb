@@ -82,7 +82,7 @@ Partial Class SubscriberEditor
         Me.Name = "SubscriberEditor"
         Me.Text = "加入者情報メンテナンス"
         AddHandler Me.Load, AddressOf Me.Editor_Load
-        AddHandler CType(Me.DGV1, System.Windows.Forms.DataGridView).CellClick, AddressOf Me.DGV1_CellClick
+        AddHandler Me.DGV1.CellClick, AddressOf Me.DGV1_CellClick
         AddHandler Me.NewButton.Click, AddressOf Me.NewButton_Click
         AddHandler Me.SaveButton.Click, AddressOf Me.SaveButton_Click
         AddHandler Me.DeleteButton.Click, AddressOf Me.DeleteButton_Click

@@ -1,9 +1,8 @@
 Namespace SubscriberMaintenance
 Public Class SubscriberEditor
     Private ReadOnly db As New Sqldb
-    Private Sqldb As Sqldb
-    Private DGV2 As Object
-    Public Property DGV1 As Object
+    Private DGV2 As DataGridView
+    Public Property DGV1 As DataGridView
 
     Private Sub Editor_Load(sender As Object, e As EventArgs)
         InitColumns()
@@ -12,14 +11,14 @@ Public Class SubscriberEditor
     End Sub
 
     Private Sub LoadList()
-        Dim DT = CType(db.ReadSQLSelect(Sqldb.TID.RD, "Select FK01, FK10, FK09, FK63, FK83 From FKLRD"), DataTable)
+        Dim DT = db.ReadSQLSelect(Sqldb.TID.RD, "Select FK01, FK10, FK09, FK63, FK83 From FKLRD")
         DGV1.DataSource = DT
     End Sub
 
     ' ****************************************
 
     Private Sub LoadDetail(customerNo As String)
-        Dim DT = CType(db.ReadSQLSelect(Sqldb.TID.RD, "Select * From FKLRD Where FK01 = '" + EscapeSql(customerNo) + "'"), DataTable)
+        Dim DT = db.ReadSQLSelect(Sqldb.TID.RD, "Select * From FKLRD Where FK01 = '" + EscapeSql(customerNo) + "'")
         Dim DLst As List(Of FieldValue) = db.DtToList_FKL(DT)
         DGV2.DataSource = DLst
     End Sub
