@@ -1,4 +1,4 @@
-''' <summary>Jobs 1-9: Form7 as the program opens it, on the real persiapanukk database.</summary>
+''' <summary>Form7 as the program opens it, on the real persiapanukk database.</summary>
 Public Class Form7Tests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 16-24: RemoteInspectionSession, with the rules that they rest on.</summary>
+''' <summary>RemoteInspectionSession's calls, with the rules that they rest on.</summary>
 Public Class RemoteInspectionSessionTests
 
     Private ReadOnly session As New SmartGlassesInspection.RemoteInspectionSession()

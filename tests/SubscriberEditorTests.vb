@@ -1,4 +1,4 @@
-''' <summary>Jobs 10-15: the subscriber editor as the program opens it, on the real RD database.</summary>
+''' <summary>The subscriber editor as the program opens it, on the real RD database.</summary>
 Public Class SubscriberEditorTests
     Implements IDisposable
 
